@@ -89,8 +89,8 @@ Public Class Form1
         sb.Append(sData)
     End Sub
 
-    Private sb As StringBuilder
-    Private archData As ArrayList
+    Private sb As New StringBuilder
+    Private archData As New ArrayList
     Private noPanel2 As Boolean
     Private counter As Integer
     Private tbSizeNow As Integer
@@ -147,7 +147,7 @@ Public Class Form1
         sb.Remove(0, sb.Length)
     End Sub
 
-    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         myPort = Nothing
     End Sub
 
@@ -382,11 +382,11 @@ Public Class Form1
         If loc > -1 And loc2 > -1 Then
             Try
                 ' The settings block runs from the first '*' to the first ';', without the ';'.
-                ' Characters 1-3 are the speed field, 5-8 the logging interval, and the name
+                ' Characters 1-3 are the speed field, 6-9 the logging interval, and the name
                 ' starts at 66. For example, "*0430/0005/..." gives rateMin 43 and rateDist 5.
                 Dim theStuff As String = TextBox1.Text.Substring(loc, loc2 - loc)
                 Dim rateMin As Integer = CInt(theStuff.Substring(1, 3))
-                Dim rateDist As Integer = CInt(theStuff.Substring(5, 4))
+                Dim rateDist As Integer = CInt(theStuff.Substring(6, 4))
                 Dim fname As String = theStuff.Substring(66)
                 ' The device value is in knots and is shown in mph: 43 × 1.15077945 = 49.48, which
                 ' CInt rounds to 49.

@@ -25,6 +25,28 @@ Public Class FormDriver
         Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' Gives the logger stand-in a memory file holding these sentences, works in a fresh folder
+    ''' (makeKML writes there) and connects through Port and Connect.
+    ''' </summary>
+    Public Sub Connect(ParamArray sentences As String())
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(folder)
+        Environment.CurrentDirectory = folder
+        IO.File.WriteAllLines(IO.Path.Combine(folder, "track.nmea"), sentences)
+        Environment.SetEnvironmentVariable("GPS_LOGGER", IO.Path.Combine(folder, "track.nmea"))
+        Click("ButtonPORT")
+        Click("Button1")
+    End Sub
+
+    ''' <summary>Clicks Download, waits for the log to be read and returns the KML file, if any.</summary>
+    Public Function Download() As XDocument
+        Click("ButtonDL")
+        Assert.True(WaitFor(Function() Find(Of Button)("ButtonDL").Enabled, 30))
+        If Not IO.File.Exists("GL50S.kml") Then Return Nothing
+        Return XDocument.Load("GL50S.kml")
+    End Function
+
     Public Function Status() As String
         Return Find(Of Label)("LabelStatus").Text
     End Function
