@@ -44,7 +44,8 @@ Namespace Global.System.IO.Ports
         ''' <summary>
         ''' Delivers the answers line by line at the baud rate (10 bits a character). DataReceived is
         ''' raised on a thread-pool thread: Form1's handlers block in ReadLine, so this thread must
-        ''' not run them.
+        ''' not run them. Its event args go as Nothing: the framework's cannot be made outside it, and
+        ''' Form1 does not read them.
         ''' </summary>
         Private Sub Transmit()
             For Each line As String In outgoing.GetConsumingEnumerable()
