@@ -113,10 +113,11 @@ Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
+            ' A port left open by an earlier connection is closed first, so it can be opened again.
+            If myPort IsNot Nothing Then myPort.Close()
             ' 4800 baud, 8 data bits, no parity, one stop bit.
             myPort = New System.IO.Ports.SerialPort(ListBoxPORTS.SelectedItem.ToString, 4800, _
                                                     System.IO.Ports.Parity.None, 8, System.IO.Ports.StopBits.One)
-            AddHandler myPort.DataReceived, AddressOf Me.myPort_DataReceived
             myPort.Handshake = IO.Ports.Handshake.RequestToSend
             ' A write blocked for more than 5 s throws, and callers report that as "Serial Port
             ' error".

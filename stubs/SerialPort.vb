@@ -16,6 +16,8 @@ Namespace Global.System.IO.Ports
         Private logger As DL_GEutil.GpsLogger
         Private ReadOnly received As New Text.StringBuilder
         Private ReadOnly outgoing As New Collections.Concurrent.BlockingCollection(Of String)
+        ' The loggers that a port is open on: a second Open on one is refused, as a port in use is.
+        Private Shared ReadOnly openOn As New HashSet(Of DL_GEutil.GpsLogger)
 
         Public Sub New(portName As String, baudRate As Integer, parity As Parity, dataBits As Integer, stopBits As StopBits)
             Me.portName = portName
@@ -30,9 +32,22 @@ Namespace Global.System.IO.Ports
 
         Public Sub Open()
             If Not GetPortNames().Contains(portName) Then Throw New IOException("The port '" & portName & "' does not exist.")
-            logger = DL_GEutil.GpsLogger.ForFile(Environment.GetEnvironmentVariable("GPS_LOGGER"))
+            Dim device As DL_GEutil.GpsLogger = DL_GEutil.GpsLogger.ForFile(Environment.GetEnvironmentVariable("GPS_LOGGER"))
+            SyncLock openOn
+                If Not openOn.Add(device) Then Throw New UnauthorizedAccessException("Access to the port '" & portName & "' is denied.")
+            End SyncLock
+            logger = device
             Dim line As New Threading.Thread(AddressOf Transmit) With {.IsBackground = True}
             line.Start()
+        End Sub
+
+        ''' <summary>Frees the logger for the next Open and ends the delivery thread.</summary>
+        Public Sub Close()
+            SyncLock openOn
+                If logger IsNot Nothing Then openOn.Remove(logger)
+            End SyncLock
+            logger = Nothing
+            outgoing.CompleteAdding()
         End Sub
 
         Public Sub WriteLine(text As String)
@@ -43,8 +58,8 @@ Namespace Global.System.IO.Ports
 
         ''' <summary>
         ''' Delivers the answers line by line at the baud rate (10 bits a character). DataReceived is
-        ''' raised on a thread-pool thread: Form1's handlers block in ReadLine, so this thread must
-        ''' not run them. Its event args go as Nothing: the framework's cannot be made outside it, and
+        ''' raised on a thread-pool thread: Form1's handler blocks in ReadLine, so this thread must
+        ''' not run it. Its event args go as Nothing: the framework's cannot be made outside it, and
         ''' Form1 does not read them.
         ''' </summary>
         Private Sub Transmit()

@@ -79,6 +79,11 @@ Public Class LoggerTests
             d.Click("Button2")
             Assert.Equal({"Serial Port error"}, d.Messages)
             Assert.Equal("Not Connected", d.Status())
+            ' Reconnecting, as the status asks, opens the port again.
+            d.Click("ButtonPORT")
+            d.Click("Button1")
+            Assert.Equal("Connected", d.Status())
+            Assert.Equal({"Serial Port error"}, d.Messages)
         End Using
     End Sub
 
