@@ -86,7 +86,9 @@ Public Class Form1
         ' TextBox1 on the UI thread. The carriage return is stripped and CRLF added back, so
         ' parseGPS and Timer2 can split and search on it.
         Dim sData As String = myPort.ReadLine.Replace(vbCr, "") & vbCrLf
-        sb.Append(sData)
+        SyncLock sb
+            sb.Append(sData)
+        End SyncLock
     End Sub
 
     Private sb As New StringBuilder
@@ -144,8 +146,10 @@ Public Class Form1
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Bytes the port's text encoding cannot map arrive as '?', so they are removed before
         ' display.
-        TextBox1.AppendText(sb.ToString.Replace("?", Nothing))
-        sb.Remove(0, sb.Length)
+        SyncLock sb
+            TextBox1.AppendText(sb.ToString.Replace("?", Nothing))
+            sb.Remove(0, sb.Length)
+        End SyncLock
     End Sub
 
     Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -163,7 +167,7 @@ Public Class Form1
         Dim aSpd, aCrs As String
         archData.Clear()
         Dim cInfo As New CultureInfo("en-US")
-        If TextBox1.Text.IndexOf("$GPRMC") > 0 Then
+        If TextBox1.Text.IndexOf("$GPRMC") >= 0 Then
             Dim subText As String = TextBox1.Text.Substring(TextBox1.Text.IndexOf("$GPRMC"))
             Dim sArray(), aValue() As String
             ' Split is given a String where it takes Char(), so only the first character, the
@@ -671,6 +675,11 @@ Public Class Form1
     End Function
 
     Private Sub myPort_ErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs) Handles myPort.ErrorReceived
+        ' Raised on a serial-port worker thread, so it runs again on the UI thread.
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New SerialErrorReceivedEventHandler(AddressOf myPort_ErrorReceived), sender, e)
+            Return
+        End If
         MsgBox("Serial Port error")
         ButtonPORT.Enabled = True
         LabelStatus.Text = "Not Connected"

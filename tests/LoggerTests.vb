@@ -134,6 +134,16 @@ Public Class LoggerTests
     End Sub
 
     <Fact>
+    Public Sub Download_ParsesAFixAtTheVeryStartOfTheText()
+        Using d As New FormDriver
+            d.Find(Of TextBox)("TextBox1").Text = "$GPRMC,120000,A,4807.038,N,01131.000,E,022.4,084.4,151226,003.1,W*6A" & vbCrLf
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(DL_GEutil.Form1).GetMethod("parseGPS", flags).Invoke(d.Form, Nothing)
+            Assert.Equal(1, CType(GetType(DL_GEutil.Form1).GetField("archData", flags).GetValue(d.Form), ArrayList).Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Download_OfAnEmptyLog_ReportsNoData()
         Using d As New FormDriver
             d.Connect()
