@@ -11,7 +11,7 @@ Public Class Form1
     ''' One logged fix. All values are held as strings ready for KML, and the time is stored as text
     ''' in the current culture.
     ''' </summary>
-    Public Class pR
+    Public Class PointRecord
         Dim m_lon As String
         Dim m_lat As String
         Dim m_adate As String
@@ -200,18 +200,18 @@ Public Class Form1
                             mn = sArray(1).Substring(2, 2)
                             sc = sArray(1).Substring(4, 2)
                             aDate = New DateTime(yr, mnth, dy, hr, mn, sc)
-                            Dim sgnNum, sgnLon As String
+                            Dim sgnLat, sgnLon As String
                             If Trim(sArray(4)) = "S" Then
-                                sgnNum = "-"
+                                sgnLat = "-"
                             Else
-                                sgnNum = ""
+                                sgnLat = ""
                             End If
                             If Trim(sArray(6)) = "W" Then
                                 sgnLon = "-"
                             Else
                                 sgnLon = ""
                             End If
-                            aLat = (sgnNum & convertGPS(sArray(3)))
+                            aLat = (sgnLat & convertGPS(sArray(3)))
                             aLon = (sgnLon & convertGPS(sArray(5)))
                             If sArray(7) <> "" Then
                                 ' Int converts the string using the current culture, so the NMEA
@@ -233,9 +233,9 @@ Public Class Form1
                                 aCrs = "000"
                             End If
                             ' RMC time is UTC. The new DateTime has Kind Unspecified, which
-                            ' ToLocalTime treats as UTC, so stored times are local; pR then
-                            ' receives the value as text formatted in the current culture.
-                            archData.Add(New pR(aLon, aLat, aDate.ToLocalTime, aSpd, aCrs))
+                            ' ToLocalTime treats as UTC, so stored times are local; PointRecord
+                            ' then receives the value as text formatted in the current culture.
+                            archData.Add(New PointRecord(aLon, aLat, aDate.ToLocalTime, aSpd, aCrs))
                         Catch ex As Exception
                         End Try
                     End If
@@ -388,15 +388,15 @@ Public Class Form1
             Try
                 ' The settings block runs from the first '*' to the first ';', without the ';'.
                 ' Characters 1-3 are the speed field, 6-9 the logging interval, and the name
-                ' starts at 66. For example, "*0430/0005/..." gives rateMin 43 and rateDist 5.
-                Dim theStuff As String = TextBox1.Text.Substring(loc, loc2 - loc)
-                Dim rateMin As Integer = CInt(theStuff.Substring(1, 3))
-                Dim rateDist As Integer = CInt(theStuff.Substring(6, 4))
-                Dim fname As String = theStuff.Substring(66)
+                ' starts at 66. For example, "*0430/0005/..." gives minSpeed 43 and logInterval 5.
+                Dim settingsBlock As String = TextBox1.Text.Substring(loc, loc2 - loc)
+                Dim minSpeed As Integer = CInt(settingsBlock.Substring(1, 3))
+                Dim logInterval As Integer = CInt(settingsBlock.Substring(6, 4))
+                Dim fname As String = settingsBlock.Substring(66)
                 ' The device value is in knots and is shown in mph: 43 × 1.15077945 = 49.48, which
                 ' CInt rounds to 49.
-                TextBox3.Text = CStr(CInt(rateMin * 1.15077945))
-                TextBox4.Text = rateDist
+                TextBox3.Text = CStr(CInt(minSpeed * 1.15077945))
+                TextBox4.Text = logInterval
                 TextBox2.Text = fname
                 ' noPanel2 is True when Download started this read. The settings then fill
                 ' TextBox2, which makeKML uses as the name, the log request is sent, and Timer3
@@ -488,34 +488,34 @@ Public Class Form1
         Panel3.SendToBack()
     End Sub
 
-    Private Function convertGPS(ByVal numBer As String) As String
+    Private Function convertGPS(ByVal coordinate As String) As String
         Try
             Dim iDec As Double
             Dim lString, mString As String
             ' Converts NMEA ddmm.mmmm or dddmm.mmmm to decimal degrees: "4807.038" gives "48" plus
             ' 7.038 / 60, which is "48.117300". With fewer than four digits before the point the
             ' fixed fallback value is returned.
-            Dim dec As Integer = numBer.IndexOf(".")
+            Dim dec As Integer = coordinate.IndexOf(".")
             If dec > 3 Then
-                lString = Microsoft.VisualBasic.Left(numBer, dec - 2)
-                mString = Mid(numBer, dec - 1)
+                lString = Microsoft.VisualBasic.Left(coordinate, dec - 2)
+                mString = Mid(coordinate, dec - 1)
                 If CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator = "," Then mString = Trim(mString.Replace(".", ","))
                 iDec = Convert.ToDouble(mString) / 60
                 ' This format uses the current culture's separator, so the next line turns a comma
                 ' back into the '.' that KML needs.
                 mString = iDec.ToString(".000000")
-                numBer = lString & Trim(mString)
-                numBer = Trim(numBer.Replace(",", "."))
+                coordinate = lString & Trim(mString)
+                coordinate = Trim(coordinate.Replace(",", "."))
                 ' The caller adds the hemisphere sign after this returns, so the sign is not
                 ' affected by this filter.
-                numBer = Regex.Replace(numBer, "[^0-9,^.]", "")
+                coordinate = Regex.Replace(coordinate, "[^0-9,^.]", "")
                 ' A zero result, like a parse failure, returns the fixed fallback instead of an
                 ' empty coordinate.
-                If CDbl(numBer) = 0 Then numBer = "37.1111"
-                Return numBer
+                If CDbl(coordinate) = 0 Then coordinate = "37.1111"
+                Return coordinate
             Else
-                numBer = "37.1111"
-                Return numBer
+                coordinate = "37.1111"
+                Return coordinate
             End If
         Catch ex As Exception
             Return "37.1111"
@@ -524,9 +524,9 @@ Public Class Form1
 
     Private Sub makeKML(ByVal theName As String, ByVal LinesOn As Boolean)
         Dim rng As Integer = 1000
-        Dim rec As pR
+        Dim rec As PointRecord
         Dim tlt As Single = 0
-        Dim tempData As New ArrayList
+        Dim fadeTable As New ArrayList
         If archData.Count > 2 Then
             ' Fade table: with 4 records shFrom is 85 and the entries are FF, AA, 55, 00, with
             ' index 0 getting FF. Hex rounds the Single, and PadLeft keeps two digits below 16.
@@ -536,7 +536,7 @@ Public Class Form1
                 shFade -= shFrom
                 Dim hx As String = Hex(shFade)
                 hx = hx.PadLeft(2, "0")
-                tempData.Add(hx)
+                fadeTable.Add(hx)
             Next
         End If
         Dim coords As String = ""
@@ -620,7 +620,7 @@ Public Class Form1
                         ' KML colours are aabbggrr, so alpha and red stay full and green comes
                         ' from the fade table: points near index 0 are yellow and those near the
                         ' end are red.
-                        .WriteElementString("color", "FF00" & tempData(i - 1) & "FF")
+                        .WriteElementString("color", "FF00" & fadeTable(i - 1) & "FF")
                         .WriteEndElement()
                         .WriteEndElement()
                         .WriteStartElement("Point")
