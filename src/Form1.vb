@@ -1,6 +1,6 @@
 Imports System.IO.Ports
 Imports System.Text
-Imports System.xml
+Imports System.Xml
 Imports System.Reflection
 Imports System.Globalization
 Imports System.Text.RegularExpressions
@@ -103,10 +103,8 @@ Public Class Form1
         Panel1.Visible = True
         Panel1.BringToFront()
         Timer1.Enabled = False
-        Dim aPorts As String()
-        aPorts = IO.Ports.SerialPort.GetPortNames
         ListBoxPORTS.Items.Clear()
-        For Each sP As String In aPorts
+        For Each sP As String In IO.Ports.SerialPort.GetPortNames
             ListBoxPORTS.Items.Add(sP)
         Next
         If ListBoxPORTS.Items.Count > 0 Then ListBoxPORTS.SelectedIndex = 0
@@ -166,10 +164,9 @@ Public Class Form1
         Dim aDate As DateTime
         Dim aSpd, aCrs As String
         archData.Clear()
-        Dim cInfo As New CultureInfo("en-US")
         If TextBox1.Text.IndexOf("$GPRMC") >= 0 Then
             Dim subText As String = TextBox1.Text.Substring(TextBox1.Text.IndexOf("$GPRMC"))
-            Dim sArray(), aValue() As String
+            Dim sArray() As String
             ' Split is given a String where it takes Char(), so only the first character, the
             ' carriage return, is used. Every piece after the first keeps a leading line feed,
             ' which the header test below accepts because it uses IndexOf instead of matching at
@@ -211,8 +208,8 @@ Public Class Form1
                             Else
                                 sgnLon = ""
                             End If
-                            aLat = (sgnLat & convertGPS(sArray(3)))
-                            aLon = (sgnLon & convertGPS(sArray(5)))
+                            aLat = sgnLat & convertGPS(sArray(3))
+                            aLon = sgnLon & convertGPS(sArray(5))
                             If sArray(7) <> "" Then
                                 ' Int converts the string using the current culture, so the NMEA
                                 ' '.' is swapped first where ',' is the separator. Knots are
@@ -340,8 +337,7 @@ Public Class Form1
 
     Private Sub ButtonERASE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonERASE.Click
 
-        Dim msgb As MsgBoxResult = MsgBox("Erase logged data?", MsgBoxStyle.OkCancel)
-        If msgb = MsgBoxResult.Ok Then
+        If MsgBox("Erase logged data?", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
             Try
                 myPort.WriteLine("@PCe")
                 MsgBox("Log Data Erased")
@@ -442,7 +438,7 @@ Public Class Form1
         Try
             ' Reverses Timer2's read: 49 / 1.15077945 = 42.58, which becomes 43 and is written as
             ' "0430/". The name ends at ';' when read back, so a ';' inside it would cut it short.
-            myPort.WriteLine("@PCsw/" & (CInt(TextBox3.Text / 1.15077945)).ToString("000") & "0/" & CInt(TextBox4.Text).ToString("0000") & "/0000/0000/0000/0000/0000/0000/0000/---9/---A/---B/---C/---D/---E/---F," & TextBox2.Text & ";")
+            myPort.WriteLine("@PCsw/" & CInt(TextBox3.Text / 1.15077945).ToString("000") & "0/" & CInt(TextBox4.Text).ToString("0000") & "/0000/0000/0000/0000/0000/0000/0000/---9/---A/---B/---C/---D/---E/---F," & TextBox2.Text & ";")
         Catch
             MsgBox("Serial Port error")
             ButtonPORT.Enabled = True
@@ -514,8 +510,7 @@ Public Class Form1
                 If CDbl(coordinate) = 0 Then coordinate = "37.1111"
                 Return coordinate
             Else
-                coordinate = "37.1111"
-                Return coordinate
+                Return "37.1111"
             End If
         Catch ex As Exception
             Return "37.1111"
@@ -557,7 +552,7 @@ Public Class Form1
             ' Callers only get here with at least one record. The last record becomes the labelled
             ' placemark and the first LineString coordinate.
             rec = archData(archData.Count - 1)                              'get the last point to view
-            coords = (rec.lon & "," & rec.lat & ",2 ")
+            coords = rec.lon & "," & rec.lat & ",2 "
             .WriteElementString("longitude", rec.lon)                       ' add <longitude> element
             .WriteElementString("latitude", rec.lat)                        ' add <latitude> element
             .WriteElementString("range", rng)                               ' add <range> element
@@ -609,7 +604,7 @@ Public Class Form1
                 ' one, and coords runs from the last index back to 0.
                 For i = archData.Count - 1 To 0 Step -1
                     Try
-                        rec = archData((i - 1))
+                        rec = archData(i - 1)
                         .WriteStartElement("Placemark")
                         .WriteStartElement("description")
                         .WriteCData(rec.aTime & "<BR>Speed=" & rec.speed & " Course=" & rec.course)
@@ -626,7 +621,7 @@ Public Class Form1
                         .WriteStartElement("Point")
                         .WriteElementString("altitudeMode", "clampedToGround")
                         .WriteElementString("coordinates", rec.lon & "," & rec.lat)
-                        coords &= (rec.lon & "," & rec.lat & ",2 ") 'create lineString coordinates
+                        coords &= rec.lon & "," & rec.lat & ",2 " 'create lineString coordinates
                         .WriteEndElement()
                         .WriteFullEndElement()
                     Catch ex As Exception
